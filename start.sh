@@ -7,7 +7,7 @@ need=""
 command -v mono >/dev/null || need="$need mono-complete"
 command -v xvfb-run >/dev/null || need="$need xvfb"
 [ -z "$need" ] || { apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y $need; }
-dotnet build src/import.vbproj -o run
+for p in src/import.vbproj stubs/Menu/Menu.vbproj stubs/OldVerIn/OldVerIn.vbproj; do dotnet build "$p" -o run; done
 mkdir -p run/C:/BW12Data
 cp -rn stubs/Util.fil stubs/Company1 run/
 cd run
