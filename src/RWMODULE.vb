@@ -55,12 +55,13 @@ LoadErr:
         End If
         For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
                                 frompath1, Microsoft.VisualBasic. _
-                                FileIO.SearchOption.SearchTopLevelOnly, patern)
+                                FileIO.SearchOption.SearchTopLevelOnly)
 
             ' LastIndexOf gives a 0-based index, and the +2 turns it into the 1-based start after
-            ' the backslash. "C:\Data\A.DAT" gives 9, and Mid returns "A.DAT".
-            pos = foundFile.ToString.LastIndexOf("\") + 2
-            listtofill.Items.Add(Mid(foundFile, pos))
+            ' the host's path separator. "C:\Data\A.DAT" gives 9, and Mid returns "A.DAT".
+            pos = foundFile.ToString.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2
+            ' Names match the pattern case-blind, and "*.*" matches every name, as on Windows.
+            If LCase(Mid(foundFile, pos)) Like LCase(Replace(patern, "*.*", "*")) Then listtofill.Items.Add(Mid(foundFile, pos))
         Next foundFile
         listtofill.Refresh()
         Application.DoEvents()

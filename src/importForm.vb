@@ -747,15 +747,15 @@ lp76:
     ''' </summary>
     Private Sub v14to27But_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles v14to15But.Click
         ' Load data with passing version data around data.
-        frompath = UCase(Trim(FPathbox.Text))
+        frompath = Trim(FPathbox.Text)
 
         ' Both paths are compared in upper case as exact strings, so a missing trailing backslash
         ' makes the same folder look different.
-        If UCase(NetPath) = frompath And ver < 27 Then
+        If UCase(NetPath) = UCase(frompath) And ver < 27 Then
             MsgBox("Folder Paths can Not be the same" & Chr(13) & "If both Folder Paths are the same Get Help 0491570156", MsgBoxStyle.Critical, "Path Error")
             Exit Sub
         End If
-        If UCase(NetPath) = frompath And ver > 26 Then
+        If UCase(NetPath) = UCase(frompath) And ver > 26 Then
             MsgBox("Folder Paths is the same" & Chr(13) & "There is no need to Import", MsgBoxStyle.Critical, "Path the Same")
             Exit Sub
         End If
@@ -1184,7 +1184,7 @@ LEr2:
 
     ''' <summary>
     ''' The user picks any file in the old company folder, and the folder is taken up to the last
-    ''' backslash. Cancelling gives an empty file name, so the folder becomes empty.
+    ''' path separator. Cancelling gives an empty file name, so the folder becomes empty.
     ''' </summary>
     Private Sub BrowseBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseBut.Click
         Dim PathCpu, retfile As String
@@ -1197,7 +1197,7 @@ LEr2:
         OpenFileDialog1.ShowDialog()
 
         retfile = OpenFileDialog1.FileName               ' Note only single file selected allowed
-        frompath = Trim(retfile.Substring(0, retfile.LastIndexOf("\") + 1))
+        frompath = Trim(retfile.Substring(0, retfile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1))
         FPathbox.Text = frompath
         ' The open dialog can change the current directory, and the rest of the program builds
         ' paths from CurDir(), so it is restored here.
