@@ -1933,10 +1933,10 @@ LoadErr:
                 ' The last four characters of the 50-column name carry the ask flags: "~"
                 ' quantity, "^" price, "*" discount and "@" cost.
                 checkornot = Right("    " & Trim(Mid(rubtext1, 26, 50)), 4)
-                If checkornot.IndexOf("~") > 0 Then partrec0.AskQut0 = "1" Else partrec0.AskQut0 = "0" '  qty
-                If checkornot.IndexOf("^") > 0 Then partrec0.AskPrice0 = "1" Else partrec0.AskPrice0 = "0" ' price
-                If checkornot.IndexOf("*") > 0 Then partrec0.AskDiscount0 = "1" Else partrec0.AskDiscount0 = "0" ' discount
-                If checkornot.IndexOf("@") > 0 Then partrec0.AskCostAt0 = "1" Else partrec0.AskCostAt0 = "0" ' cost at
+                If checkornot.IndexOf("~") >= 0 Then partrec0.AskQut0 = "1" Else partrec0.AskQut0 = "0" '  qty
+                If checkornot.IndexOf("^") >= 0 Then partrec0.AskPrice0 = "1" Else partrec0.AskPrice0 = "0" ' price
+                If checkornot.IndexOf("*") >= 0 Then partrec0.AskDiscount0 = "1" Else partrec0.AskDiscount0 = "0" ' discount
+                If checkornot.IndexOf("@") >= 0 Then partrec0.AskCostAt0 = "1" Else partrec0.AskCostAt0 = "0" ' cost at
                 ' Stock is cut or padded to exactly eight characters.
                 partrec0.Stock0 = Mid(Trim(Mid(rubtext2, 57, 6)) & "        ", 1, 8)
                 partrec0.NormHeld0 = Trim(Mid(rubtext2, 45, 6)) & " "

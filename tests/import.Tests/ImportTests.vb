@@ -1,6 +1,6 @@
 ' Import versions 14 to 27: the file listing and the upgrades that STEP 3 runs on NetPath.
 Public Class ImportTests
-    Private ReadOnly dir As String = TestData.NewFolder()
+    Inherits ProgramTest
 
     <Fact>
     Public Sub FileFillListGivesBareNamesMatchedCaseBlind()

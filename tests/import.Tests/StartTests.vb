@@ -2,7 +2,7 @@
 
 ' The start's own routines: Util.fil, the company folder, the tax year and the master PIN.
 Public Class StartTests
-    Private ReadOnly dir As String = TestData.NewFolder()
+    Inherits ProgramTest
 
     <Fact>
     Public Sub LoadNoPathReadsUtilFil()
