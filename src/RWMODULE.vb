@@ -2230,8 +2230,8 @@ loadErr:
                 ledrec0.bankname0 = Mid(chars, 170, 25)
                 ledrec0.branchdep0 = Mid(chars, 195, 28)
                 ledrec0.accountdep0 = Mid(chars, 223, 28)
-                ' araynum0 is seven characters with a leading zero, so 12 becomes "0000012".
-                ledrec0.araynum0 = Format(araycnt, "#000000")
+                ' araynum0 is five digits with leading zeros, so 12 becomes "00012".
+                ledrec0.araynum0 = Format(araycnt, "00000")
                 ledrec0.reconDate0 = "          "
                 ledrec0.AcctSuppNum0 = "00000"
                 ledrec0.spare0 = " "
