@@ -28,12 +28,12 @@ Public Class ConvertTests
         File.WriteAllText(dir & "01-1998.ab0", Rec(128, 1, "HEADER") &
                           Rec(128, 5, "05", 7, "03", 9, "7", 11, "JOHN SMITH", 61, "12.5", 110, "2003") &
                           Rec(128, 5, "00", 7, "03", 11, "NO CATEGORY") &
-                          Rec(128, 5, "75", 7, "04", 11, "SALE", 85, "DEP1"))
+                          Rec(128, 5, "70", 7, "04", 11, "SALE", 85, "DEP1"))
         RWmod.LOADFiles(dir & "01-1998.ab0", dir & "01-1998.LG6", ledOldLn, ledln)
         Dim one = RecordOf(dir & "01-1998.LG6", ledln, 1), two = RecordOf(dir & "01-1998.LG6", ledln, 2)
         Assert.Equal("0000100503200307John Smith", one.Substring(0, 26))
         Assert.Equal(" 0000012.50", one.Substring(101, 11))
-        Assert.Equal("0000210604199800Sale", two.Substring(0, 20))
+        Assert.Equal("0000210104199800Sale", two.Substring(0, 20))
         Assert.Equal("DEP1    ", two.Substring(145, 8))
         Assert.Equal("", RecordOf(dir & "01-1998.LG6", ledln, 3))
     End Sub
