@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")"
 need=""
 command -v mono >/dev/null || need="$need mono-complete"
-command -v xvfb-run >/dev/null || need="$need xvfb"
+command -v xvfb-run >/dev/null || need="$need xvfb xauth"
 [ -z "$need" ] || { apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y $need; }
 for p in src/import.vbproj stubs/Menu/Menu.vbproj stubs/OldVerIn/OldVerIn.vbproj; do dotnet build "$p" -o run; done
 mkdir -p run/C:/BW12Data
