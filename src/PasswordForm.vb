@@ -2,9 +2,7 @@ Public Class PasswordForm
     Dim pin As String
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         PasswordBox.Focus()
-        Dim sloang As Integer
-        sloang = ((Now.Month + Now.Year) * 3) / 2
-        If Trim(PasswordBox.Text) = pin Or Trim(PasswordBox.Text) = Trim(Str(sloang)) Or Val(PasswordBox.Text) = -6076 Then
+        If Trim(PasswordBox.Text) = pin Then
             Me.Hide()
         Else
             password = 0
@@ -36,7 +34,7 @@ Public Class PasswordForm
     End Sub
 
     Private Sub PasswordForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
-        If unlockck.Checked = True Then
+        If unlockck.Checked = True And password = 12 Then
             Me.Hide()
         End If
         Dim pinsetupFilen As String

@@ -33,7 +33,10 @@ Public Class StartTests
     <Theory>
     <InlineData("1234", 1)>
     <InlineData("9999", 0)>
+    <InlineData("-6076", 0)>
+    <InlineData("month and year", 0)>
     Public Sub MasterPinKeepsOrDropsThePassword(typed As String, expected As Integer)
+        If typed = "month and year" Then typed = Trim(Str(((Now.Month + Now.Year) * 3) / 2))
         NetPath = dir
         computer = "7"
         File.WriteAllText(dir & "pinSetup7.fil", "1234".PadRight(pinsetupln))
@@ -44,5 +47,18 @@ Public Class StartTests
             f.OK_Button.PerformClick()
         End Using
         Assert.Equal(expected, password)
+    End Sub
+
+    <Fact>
+    Public Sub KeepUnlockedDoesNotPassTheMasterPin()
+        NetPath = dir
+        computer = "7"
+        File.WriteAllText(dir & "pinSetup7.fil", "1234".PadRight(pinsetupln))
+        password = 1
+        Using f As New PasswordForm()
+            f.unlockck.Checked = True
+            f.Show()
+            Assert.True(f.Visible)
+        End Using
     End Sub
 End Class
