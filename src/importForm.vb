@@ -761,8 +761,8 @@ lp76:
         End If
         ' Reads the character just before the trailing backslash as the source company number. For
         ' example, "D:\OLD\COMPANY3\" gives 3. A path without a trailing backslash reads a
-        ' different character.
-        If Val(Mid(frompath, Len(frompath) - 1, 1)) <> Val(Utilfile0.CompanyNum0) Then
+        ' different character, and an empty or one-character path reads a space.
+        If Val(Mid("  " & frompath, Len(frompath) + 1, 1)) <> Val(Utilfile0.CompanyNum0) Then
             If MsgBox("The Company numbers are Not the same Is this ok" & Chr(13) & "From " & frompath & Chr(13) & "  To  : " & UCase(NetPath), MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Check Path") = MsgBoxResult.No Then Exit Sub
         End If
 
@@ -997,7 +997,7 @@ lp76:
         End If
 
         ' Empty marker file in NetPath recording which version the data came from.
-        File.Create(NetPath & Format(System.DateTime.Now, "0 d-M-yy") & "updated from version" & ver & ".old")
+        File.Create(NetPath & Format(System.DateTime.Now, "0 d-M-yy") & "updated from version" & ver & ".old").Close()
 
         ' The layout upgrades below are the same ones the version 6 to 13 path runs, and they
         ' apply only to sources before 23.

@@ -37,6 +37,23 @@ Public Class ImportTests
         Assert.Single(Directory.GetFiles(company, "*.old"))
     End Sub
 
+    <Fact>
+    Public Sub Step3WithAnEmptyFolderBoxDoesNotCrash()
+        NetPath = dir & "Company1\"
+        Utilfile0.CompanyNum0 = "1"
+        Dim here As String = CurDir()
+        ChDir(dir)
+        Try
+            Using f As New importForm()
+                GetType(importForm).GetField("ver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 15)
+                f.FPathbox.Text = ""
+                GetType(importForm).GetMethod("v14to27But_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.v14to15But, EventArgs.Empty})
+            End Using
+        Finally
+            ChDir(here)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData(1, 416, 448)>
     <InlineData(2, 512, 640)>
