@@ -303,6 +303,8 @@ LoadErr:
 
         endi = (Val(file1.Length) / oldln)
         If endi < 1 Then
+            file1.Close()
+            file2.Close()
             Exit Sub
         End If
 

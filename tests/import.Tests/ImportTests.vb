@@ -75,6 +75,15 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub UpRecLeavesAFileShorterThanARecordUnlocked()
+        NetPath = dir
+        File.WriteAllText(dir & "Shop.pbf", "P1")
+        RWmod.upRec("Shop.pbf", "Shop.pbr", 1, CNT, 416, 448)
+        File.Open(dir & "Shop.pbf", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        File.Open(dir & "Shop.pbr", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+    End Sub
+
+    <Fact>
     Public Sub UpRecPassesRecordsThroughTheFilterWhenItIsOn()
         Dim filterCk = Global.import.My.MyProject.Forms.importForm.filterCk
         NetPath = dir
