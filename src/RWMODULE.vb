@@ -1966,8 +1966,8 @@ LoadErr:
                 partrec0.partnote0 = Trim(Mid(rubtext2, 78, 48)).PadRight(50)
                 ' The picture name is body columns 143-157 with ".bmp" added, padded to 35.
                 partrec0.partpict0 = (Trim(Mid(rubtext2, 143, 15)) & ".bmp").PadRight(35)
-                ' Errors are ignored from here for the rest of the sub, including later records
-                ' and the closing steps. This lets a missing picture file not stop the import.
+                ' Errors in the picture copy are ignored, so a missing picture file does not stop
+                ' the import.
                 On Error Resume Next  ' Force If they do now exist no problem
                 If Trim(partrec0.partpict0) <> "" Then
                     ' A path in body columns 158-187 is the picture's folder. When it is blank,
@@ -1979,6 +1979,7 @@ LoadErr:
 
                     End If
                 End If
+                On Error GoTo LoadErr
                 FilePut(3, partrec0, H)
             End If
             '
@@ -2324,7 +2325,7 @@ loadErr:
         If file1 IsNot Nothing Then file1.Close()
         FileClose(2)
 
-        MsgBox(openname1 & Str(I) & " Record could not be loaded " & Err.Description)
+        MsgBox(openname1 & Str(recno) & " Record could not be loaded " & Err.Description)
         endi = 0
     End Sub
     Public Sub LoadUserNameTo6(ByVal openname As String, ByRef araycnt As Integer, ByVal ln As Integer)
