@@ -130,6 +130,8 @@ Public Class importForm
             password = 1
 
             PasswordForm.ShowDialog()
+            ' The dialog ends by hiding itself, which under Mono leaves this form disabled.
+            Me.Enabled = True
             If password = 0 Then
                 Application.Exit()
                 End
