@@ -42,7 +42,7 @@ Partial Class importForm
         Me.helpBut = New System.Windows.Forms.Button()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.folderPanel = New System.Windows.Forms.Panel()
-        Me.v14to15But = New System.Windows.Forms.Button()
+        Me.v14to27But = New System.Windows.Forms.Button()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.toPathLabel = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
@@ -276,16 +276,16 @@ Partial Class importForm
         Me.folderPanel.TabIndex = 46
         Me.folderPanel.Visible = False
         '
-        'v14to15But
+        'v14to27But
         '
-        Me.v14to15But.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.v14to15But.Location = New System.Drawing.Point(214, 207)
-        Me.v14to15But.Name = "v14to15But"
-        Me.v14to15But.Size = New System.Drawing.Size(284, 55)
-        Me.v14to15But.TabIndex = 47
-        Me.v14to15But.Text = "STEP 3:  Import version15 to 16"
-        Me.v14to15But.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
-        Me.v14to15But.UseVisualStyleBackColor = True
+        Me.v14to27But.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.v14to27But.Location = New System.Drawing.Point(214, 207)
+        Me.v14to27But.Name = "v14to27But"
+        Me.v14to27But.Size = New System.Drawing.Size(284, 55)
+        Me.v14to27But.TabIndex = 47
+        Me.v14to27But.Text = "STEP 3:  Import version15 to 16"
+        Me.v14to27But.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.v14to27But.UseVisualStyleBackColor = True
         '
         'Label8
         '
@@ -365,7 +365,7 @@ Partial Class importForm
         Me.Controls.Add(Me.Label9)
         Me.Controls.Add(Me.toPathLabel)
         Me.Controls.Add(Me.Label8)
-        Me.Controls.Add(Me.v14to15But)
+        Me.Controls.Add(Me.v14to27But)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.helpBut)
         Me.Controls.Add(Me.Label7)
@@ -413,7 +413,7 @@ Partial Class importForm
     Friend WithEvents helpBut As System.Windows.Forms.Button
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents folderPanel As System.Windows.Forms.Panel
-    Friend WithEvents v14to15But As System.Windows.Forms.Button
+    Friend WithEvents v14to27But As System.Windows.Forms.Button
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents toPathLabel As System.Windows.Forms.Label
     Friend WithEvents Label9 As System.Windows.Forms.Label

@@ -204,68 +204,68 @@ lp76:
 
             oldverBut.Visible = False
             OkImportBut.Visible = False
-            v14to15But.Visible = True
+            v14to27But.Visible = True
             folderPanel.Top = 129
             folderPanel.Left = 10
             folderPanel.Visible = True
             FileListBox.Visible = False
 
             If ver = 14 Then
-                v14to15But.Text = "STEP 3:  Import version14 to 27"
+                v14to27But.Text = "STEP 3:  Import version14 to 27"
                 ' The default source is on the same drive as the current directory. Mid(CurDir(),
                 ' 1, 2) turns "D:\Apps" into "D:".
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex14\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 15 Then
-                v14to15But.Text = "STEP 3:  Import version15 to 27"
+                v14to27But.Text = "STEP 3:  Import version15 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex15\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 16 Then
-                v14to15But.Text = "STEP 3:  Import version16 to 27"
+                v14to27But.Text = "STEP 3:  Import version16 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex16\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 17 Then
-                v14to15But.Text = "STEP 3:  Import version17 to 27"
+                v14to27But.Text = "STEP 3:  Import version17 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex17\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 18 Then
-                v14to15But.Text = "STEP 3:  Import version18 to 27"
+                v14to27But.Text = "STEP 3:  Import version18 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex18\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 19 Then
-                v14to15But.Text = "STEP 3:  Import version19 to 27"
+                v14to27But.Text = "STEP 3:  Import version19 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex19\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 20 Then
-                v14to15But.Text = "STEP 3:  Import version20 to 27"
+                v14to27But.Text = "STEP 3:  Import version20 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex20\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 21 Then
-                v14to15But.Text = "STEP 3:  Import version21 to 27"
+                v14to27But.Text = "STEP 3:  Import version21 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex21\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 22 Then
-                v14to15But.Text = "STEP 3:  Import version22 to 27"
+                v14to27But.Text = "STEP 3:  Import version22 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex22\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 23 Then
-                v14to15But.Text = "STEP 3:  Import version23 to 27"
+                v14to27But.Text = "STEP 3:  Import version23 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex23\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 24 Then
-                v14to15But.Text = "STEP 3:  Import version24 to 27"
+                v14to27But.Text = "STEP 3:  Import version24 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex24\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 25 Then
-                v14to15But.Text = "STEP 3:  Import version25 to 27"
+                v14to27But.Text = "STEP 3:  Import version25 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex25\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 26 Then
-                v14to15But.Text = "STEP 3:  Import version26 to 27"
+                v14to27But.Text = "STEP 3:  Import version26 to 27"
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex26\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
             If ver = 27 Then
-                v14to15But.Text = "STEP 3:  Move Data to the" & Chr(13) & "Copy to Folder below."
+                v14to27But.Text = "STEP 3:  Move Data to the" & Chr(13) & "Copy to Folder below."
                 ' Version 27 (move only) defaults to the version 26 company folder.
                 FPathbox.Text = Mid(CurDir(), 1, 2) & "\GarroNex26\Company" & Trim(Utilfile0.CompanyNum0) & "\"
             End If
@@ -280,7 +280,7 @@ lp76:
 
         Else                        ' just do to version 12
 
-            v14to15But.Visible = False
+            v14to27But.Visible = False
             oldverBut.Visible = True
             OkImportBut.Visible = True
 
@@ -747,7 +747,7 @@ lp76:
     ''' version needs. It then deletes old archives and copies docman and Pictures. The version
     ''' checks below run in version order and each depends on the copy done first.
     ''' </summary>
-    Private Sub v14to27But_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles v14to15But.Click
+    Private Sub v14to27But_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles v14to27But.Click
         ' Load data with passing version data around data.
         frompath = Trim(FPathbox.Text)
 
@@ -792,7 +792,7 @@ lp76:
         End If
 
 
-        v14to15But.Visible = False
+        v14to27But.Visible = False
         Panel1.Visible = True
         folderPanel.Visible = False
         FileListBox.Visible = True

@@ -28,7 +28,7 @@ Public Class ImportTests
         Using f As New importForm()
             GetType(importForm).GetField("ver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 15)
             f.FPathbox.Text = old
-            GetType(importForm).GetMethod("v14to27But_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.v14to15But, EventArgs.Empty})
+            GetType(importForm).GetMethod("v14to27But_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.v14to27But, EventArgs.Empty})
         End Using
         Assert.Equal(448, New FileInfo(company & "Shop.pbr").Length)
         Assert.Equal(320, New FileInfo(company & "02-2012.LG3").Length)
@@ -47,7 +47,7 @@ Public Class ImportTests
             Using f As New importForm()
                 GetType(importForm).GetField("ver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 15)
                 f.FPathbox.Text = ""
-                GetType(importForm).GetMethod("v14to27But_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.v14to15But, EventArgs.Empty})
+                GetType(importForm).GetMethod("v14to27But_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.v14to27But, EventArgs.Empty})
             End Using
         Finally
             ChDir(here)
