@@ -140,7 +140,7 @@ Public Class importForm
 
 ' Re-entry point for the version prompt, used when the input is too long or the version is below
 ' 6.
-lp76:
+askVersion:
 
         If Trim(Command()) = "" Or Val(Mid(Command, 1, 2)) = 26 Then
 
@@ -161,7 +161,7 @@ lp76:
 
             ' More than two characters repeats the prompt. Two characters that are not a number
             ' give version 0 and exit at the check below.
-            If Len(Trim(Rub)) > 2 Then GoTo lp76
+            If Len(Trim(Rub)) > 2 Then GoTo askVersion
 
             ver = Val(Rub)
 
@@ -194,7 +194,7 @@ lp76:
 
         Else
             MsgBox("Ring GarroNex for help 0491570156")
-            GoTo lp76
+            GoTo askVersion
 
         End If
 
@@ -662,7 +662,7 @@ lp76:
 
         RWmod.FileFillList(FileListBox, NetPath, "*namedata.bw1", 0)
         FileListBox.Refresh()    ' display always update
-        Dim tyyp As String = " "
+        Dim accountType As String = " "
 
         For ctr = 0 To FileListBox.Items.Count - 1
 
@@ -670,18 +670,18 @@ lp76:
             ' A name starting with A is the customer file (ANamedata.bw1). Any other name is
             ' treated as the supplier file.
             If UCase(Mid(Trim(FileListBox.Text), 1, 1)) = "A" Then
-                tyyp = "CUSTOMERS."
+                accountType = "CUSTOMERS."
             Else
-                tyyp = "SUPPLIERS."
+                accountType = "SUPPLIERS."
 
             End If
-            If MsgBox("Versions 23 has a Credit Limit for " & tyyp _
+            If MsgBox("Versions 23 has a Credit Limit for " & accountType _
                         & Chr(13) & "Do you with to set a Default Value" _
-                        & Chr(13) & "for all " & tyyp & " Until you get time to adjust to each account later?", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "PLEASE READ") = MsgBoxResult.Yes Then
+                        & Chr(13) & "for all " & accountType & " Until you get time to adjust to each account later?", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "PLEASE READ") = MsgBoxResult.Yes Then
                 ' credlimit is set per file, just before that file's upRec call. Val of text that
                 ' is not a number gives 0, which the prompt describes as no limit checking.
                 credlimit = Val(InputBox("Input Default Credit Limit (do Not type $ signs) " _
-                & Chr(13) & "0 = NO checking of limit", "Type Amount for " & tyyp, "0"))       ' optional inport startdate for old account
+                & Chr(13) & "0 = NO checking of limit", "Type Amount for " & accountType, "0"))
             Else
                 credlimit = 0
             End If
@@ -799,7 +799,7 @@ lp76:
 
         ' for version 
         Dim filename, SAfilen, fileN As String
-        Dim ctr, part, typ, ctr2 As Integer         ' standard for loadone loadsaveend sub
+        Dim ctr, part, typ, tillnum As Integer         ' standard for loadone loadsaveend sub
         ' AllSetup.fil is read from the source folder because nothing has been copied into NetPath
         ' yet at this point.
         filename = frompath & "AllSetup.fil"
@@ -982,15 +982,15 @@ lp76:
                 Rub = Mid(FileListBox.Text, 1, 5) & "_top.arc"
                 If Len(FileListBox.Text) = 14 Then
                     Rub = Rub & Mid(FileListBox.Text, 10, 1)
-                    ' ctr2 is the trailing archive number, such as 5 or 12. Load21archivesSave22
+                    ' tillnum is the trailing archive number, such as 5 or 12. Load21archivesSave22
                     ' receives it along with the 338 and 350 record lengths.
-                    ctr2 = Val(Mid(FileListBox.Text, 10, 1))
+                    tillnum = Val(Mid(FileListBox.Text, 10, 1))
 
                 Else
                     Rub = Rub & Mid(FileListBox.Text, 10, 2)
-                    ctr2 = Val(Mid(FileListBox.Text, 10, 2))
+                    tillnum = Val(Mid(FileListBox.Text, 10, 2))
                 End If
-                RWmod.Load21archivesSave22(Trim(FileListBox.Text), Trim(Rub), 338, 350, ctr2)                                 'Bot and tops at version 21 come together 22nd with Tops moved down to next as need to be fatter at 21 level
+                RWmod.Load21archivesSave22(Trim(FileListBox.Text), Trim(Rub), 338, 350, tillnum)                                 'Bot and tops at version 21 come together 22nd with Tops moved down to next as need to be fatter at 21 level
             Next
 
             ' The original top archives in NetPath are deleted only after every one has been
@@ -1062,22 +1062,22 @@ lp76:
             fileN = "*namedata.bw1"
             RWmod.FileFillList(FileListBox, NetPath, fileN, 0)
             FileListBox.Refresh()    ' display always update
-            Dim tyyep As String = " "
+            Dim accountType As String = " "
 
             For ctr = 0 To FileListBox.Items.Count - 1
 
                 FileListBox.SetSelected(ctr, True)
                 If UCase(Mid(Trim(FileListBox.Text), 1, 1)) = "A" Then
-                    tyyep = "CUSTOMERS."
+                    accountType = "CUSTOMERS."
                 Else
-                    tyyep = "SUPPLIERS."
+                    accountType = "SUPPLIERS."
 
                 End If
-                If MsgBox("Versions 23 has a Credit Limit for " & tyyep _
+                If MsgBox("Versions 23 has a Credit Limit for " & accountType _
                             & Chr(13) & "Do you with to set a Default Value" _
-                            & Chr(13) & "for all " & tyyep & " Until you get time to adjust to each account later?", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "PLEASE READ") = MsgBoxResult.Yes Then
+                            & Chr(13) & "for all " & accountType & " Until you get time to adjust to each account later?", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "PLEASE READ") = MsgBoxResult.Yes Then
                     credlimit = Val(InputBox("Input Default Credit Limit (do not type $ signs) " _
-                    & Chr(13) & "0 = NO checking of limit", "Type Amount for " & tyyep, "0"))       ' optional inport startdate for old account
+                    & Chr(13) & "0 = NO checking of limit", "Type Amount for " & accountType, "0"))
                 Else
                     credlimit = 0
                 End If
