@@ -587,14 +587,8 @@ askVersion:
         Next
 
         ProgressBar1.Value = 90
-        Dim This1CSV = "ANamedata.bw1"         ' added ability to load CSV data
-        Dim ac4 As Integer = 0
-        RWmod.LoadCustAddContact(This1CSV, ac4, Scustln)
-
-
-        Dim This2CSV = "SNamedata.bw1"         ' added ability to load CSV data
-        ac4 = 0
-        RWmod.LoadCustAddContact(This2CSV, ac4, Scustln)
+        RWmod.LoadCustAddContact("ANamedata.bw1", 0, Scustln)
+        RWmod.LoadCustAddContact("SNamedata.bw1", 0, Scustln)
 
         Me.Refresh()
         Application.DoEvents()
@@ -798,7 +792,7 @@ askVersion:
         FileListBox.Visible = True
 
         ' for version 
-        Dim filename, SAfilen, fileN As String
+        Dim filename, fileN As String
         Dim ctr, part, typ, tillnum As Integer         ' standard for loadone loadsaveend sub
         ' AllSetup.fil is read from the source folder because nothing has been copied into NetPath
         ' yet at this point.
@@ -817,7 +811,6 @@ askVersion:
         If firstmonth < 1 Or firstmonth > 12 Then firstmonth = 7
 
         TaxYearSet()
-        SAfilen = ""
         fileN = ""
 
 
@@ -862,10 +855,9 @@ askVersion:
             For ctr = 0 To FileListBox.Items.Count - 1
 
                 FileListBox.SetSelected(ctr, True)
-                Dim This22CSV = Trim(FileListBox.Text)      ' telephone unchanged accounts not in this version need to add username and passwords.
                 typ = 0
 
-                RWmod.updatePayrun(This22CSV, typ, 490)
+                RWmod.updatePayrun(Trim(FileListBox.Text), typ, 490)
                 ProgressBar1.Value = (30 + ctr)
                 ProgressBar1.Refresh()
                 Application.DoEvents()
@@ -883,11 +875,9 @@ askVersion:
             For ctr = 0 To FileListBox.Items.Count - 1
 
                 FileListBox.SetSelected(ctr, True)
-                Dim This22CSV = Trim(FileListBox.Text)      ' telephone unchanged accounts not in this version need to add username and passwords.
-
                 typ = 0
 
-                RWmod.Load14Ledto16LG6(This22CSV, typ, led14_15ln)
+                RWmod.Load14Ledto16LG6(Trim(FileListBox.Text), typ, led14_15ln)
                 ProgressBar1.Value = (40 + (20 / (FileListBox.Items.Count / (ctr + 1))))
                 ProgressBar1.Refresh()
                 Application.DoEvents()
@@ -899,11 +889,9 @@ askVersion:
             For ctr = 0 To FileListBox.Items.Count - 1
 
                 FileListBox.SetSelected(ctr, True)
-                Dim This6CSV = Trim(FileListBox.Text)      ' telephone unchanged accounts not in this version need to add username and passwords.
-
                 ' save data
                 typ = 0
-                RWmod.LoadUserNameTo6(This6CSV, typ, 16)     ' 16 will add a number to write data.
+                RWmod.LoadUserNameTo6(Trim(FileListBox.Text), typ, 16)     ' 16 is the length of an old username record.
             Next
         Else
             If ver > 15 Then
@@ -913,13 +901,11 @@ askVersion:
         End If
         ' Contact and address details are added to both name files for sources before version 18.
         If ver < 18 Then                'version18 had the contact stuff added for addresses and contact details
-            Dim This1CSV = "ANamedata.bw1"         ' added ability to load CSV data
             typ = 0
-            RWmod.LoadCustAddContact(This1CSV, typ, Scustln)
+            RWmod.LoadCustAddContact("ANamedata.bw1", typ, Scustln)
 
-            Dim This3CSV = "SNamedata.bw1"         ' added ability to load CSV data
             typ = 0
-            RWmod.LoadCustAddContact(This3CSV, typ, Scustln)
+            RWmod.LoadCustAddContact("SNamedata.bw1", typ, Scustln)
         End If
 
         ' Does need to delete files older than 3 yesr on all versions
@@ -949,10 +935,9 @@ askVersion:
             For ctr = 0 To FileListBox.Items.Count - 1
 
                 FileListBox.SetSelected(ctr, True)
-                Dim This8CSV = Trim(FileListBox.Text)      ' telephone unchanged accounts not in this version need to add username and passwords.
                 typ = 0
                 part = 1
-                RWmod.loadone(This8CSV, typ, part, 17, 2048)
+                RWmod.loadone(Trim(FileListBox.Text), typ, part, 17, 2048)
             Next
 
             fileN = "??-??-bot*.arc"
