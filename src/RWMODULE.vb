@@ -1264,7 +1264,7 @@ LoadErr:
         Dim rubtext1, rubtext2 As String
         Dim H As Integer
         Dim Y As Integer
-        Dim idiot, idiot1, idiot2, idiot3 As Decimal
+        Dim price, markup, tax As Decimal
 
         jj1 = file1.Length
         jj2 = file2.Length
@@ -1383,24 +1383,23 @@ LoadErr:
                     IvBot10.linePg10(Y).cost0 = Mid(rubtext2, 263 + Y * 119, 10)
                     IvBot10.linePg10(Y).tax0 = Mid(rubtext2, 281 + Y * 119, 4)
                     IvBot10.linePg10(Y).TaxBeforMarkup0 = Mid(rubtext2, 293 + Y * 119, 1)
-                    idiot = Val(IvBot10.linePg10(Y).cost0)
-                    idiot2 = Val(IvBot10.linePg10(Y).Qty0)
+                    price = Val(IvBot10.linePg10(Y).cost0)
                     '
-                    idiot1 = (idiot * (Val(Mid(rubtext2, 285 + Y * 119, 8)) / 100))
+                    markup = (price * (Val(Mid(rubtext2, 285 + Y * 119, 8)) / 100))
                     ' When the flag is set, tax is worked on the bare cost and the markup is added
                     ' untaxed. Otherwise tax is worked on cost plus markup. With cost 10, markup
                     ' 50 and tax 10, a set flag gives 10 + 5 + 1 = 16.00 and a clear flag gives 15
                     ' + 1.5 = 16.50.
                     If Val(IvBot10.linePg10(Y).TaxBeforMarkup0) <> 0 Then
-                        idiot3 = idiot * (Val(IvBot10.linePg10(Y).tax0) / 100)
-                        idiot = idiot + idiot1 ' apply markup before tax calc
+                        tax = price * (Val(IvBot10.linePg10(Y).tax0) / 100)
+                        price = price + markup ' apply markup before tax calc
                     Else
-                        idiot = idiot + idiot1 ' markap was not taxed
-                        idiot3 = idiot * Val(IvBot10.linePg10(Y).tax0) / 100
+                        price = price + markup ' markap was not taxed
+                        tax = price * Val(IvBot10.linePg10(Y).tax0) / 100
                     End If
-                    idiot = idiot + idiot3
+                    price = price + tax
 
-                    IvBot10.linePg10(Y).Sell0 = Format(idiot, "0.00")
+                    IvBot10.linePg10(Y).Sell0 = Format(price, "0.00")
 
                     IvBot10.linePg10(Y).Retail0 = Mid(rubtext2, 294 + Y * 119, 10)
                     IvBot10.linePg10(Y).bin0 = Space(6)
@@ -1446,7 +1445,7 @@ LoadErr:
         ReDim IvBot20.linePg20(59)
         importForm.counterlabel.Text = CStr(0) & " " & fromname
         Dim Y As Integer
-        Dim jdiot1, jdiot2, jdiot3, jdiot4 As Decimal
+        Dim price, markup, tax As Decimal
         jj = 1
         Dim file2 As New System.IO.FileStream(fromname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         FileOpen(1, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
@@ -1497,23 +1496,22 @@ LoadErr:
                         IvBot20.linePg20(Y).cost0 = Mid(datumname, 79 + Y * 119, 10)
                         IvBot20.linePg20(Y).tax0 = Mid(datumname, 97 + Y * 119, 4)
                         IvBot20.linePg20(Y).TaxBeforMarkup0 = Mid(datumname, 109 + Y * 119, 1)
-                        jdiot1 = Val(IvBot20.linePg20(Y).cost0)
-                        jdiot2 = Val(IvBot20.linePg20(Y).Qty0)
+                        price = Val(IvBot20.linePg20(Y).cost0)
                         '
-                        jdiot3 = (jdiot1 * (Val(Mid(datumname, 101 + Y * 119, 8)) / 100))    'the markup
+                        markup = (price * (Val(Mid(datumname, 101 + Y * 119, 8)) / 100))    'the markup
                         ' This follows the same rule as invtopLOAD. With a nonzero flag, tax is
                         ' taken on cost before markup; otherwise it is taken on the marked-up
                         ' cost.
                         If Val(IvBot20.linePg20(Y).TaxBeforMarkup0) <> 0 Then
-                            jdiot4 = jdiot1 * (Val(IvBot20.linePg20(Y).tax0) / 100)        'the tax
-                            jdiot1 = jdiot1 + jdiot3
+                            tax = price * (Val(IvBot20.linePg20(Y).tax0) / 100)        'the tax
+                            price = price + markup
                         Else
-                            jdiot1 = jdiot1 + jdiot3
-                            jdiot4 = jdiot1 * Val(IvBot20.linePg20(Y).tax0) / 100   '  tax applied after markup
+                            price = price + markup
+                            tax = price * Val(IvBot20.linePg20(Y).tax0) / 100   '  tax applied after markup
                         End If
-                        jdiot1 = jdiot1 + jdiot4 ' the selling
+                        price = price + tax ' the selling
 
-                        IvBot20.linePg20(Y).Sell0 = Format(jdiot1, "0.00")
+                        IvBot20.linePg20(Y).Sell0 = Format(price, "0.00")
                         IvBot20.linePg20(Y).Retail0 = Mid(datumname, 110 + Y * 119, 10)
                         IvBot20.linePg20(Y).bin0 = Space(6)
                         IvBot20.linePg20(Y).linkQty0 = Space(6)
@@ -1816,7 +1814,7 @@ LoadErr:
         importForm.FileListBox.Refresh()
         importForm.counterlabel.Text = CStr(0) & " " & fTname
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
-        Dim idiot, idiot1, idiot2 As Decimal
+        Dim price, markup, tax As Decimal
         Dim H As Integer
         Dim file1 As New System.IO.FileStream(fTname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         Dim file2 As New System.IO.FileStream(fBName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
@@ -1881,44 +1879,44 @@ LoadErr:
                 partrec0.TaxBeforMarkup0 = Val(Mid(rubtext2, 127, 2)).ToString  ' new w8f  
                 partrec0.Points0 = "1"
 
-                idiot = Val(partrec0.cost0)
-                idiot2 = (idiot * (Val(Mid(rubtext2, 15, 8)) / 100))
+                price = Val(partrec0.cost0)
+                markup = (price * (Val(Mid(rubtext2, 15, 8)) / 100))
                 ' This uses the same tax-before-markup rule as the invoice lines. It is repeated
                 ' below for each of the three markups read from columns 15, 23 and 31.
                 If Val(partrec0.TaxBeforMarkup0) <> 0 Then
-                    idiot1 = idiot * (Val(partrec0.tax0) / 100)
-                    idiot = idiot + idiot2 + idiot1
+                    tax = price * (Val(partrec0.tax0) / 100)
+                    price = price + markup + tax
                 Else
-                    idiot = idiot + idiot2 ' markap was not taxed
-                    idiot1 = idiot * Val(partrec0.tax0) / 100
-                    idiot = idiot + idiot1
+                    price = price + markup ' markap was not taxed
+                    tax = price * Val(partrec0.tax0) / 100
+                    price = price + tax
                 End If
-                partrec0.wholeSale0 = Format(idiot, "0.00") & " "  'mup1
-                idiot = Val(partrec0.cost0)
-                idiot2 = (idiot * (Val(Mid(rubtext2, 23, 8)) / 100))
+                partrec0.wholeSale0 = Format(price, "0.00") & " "  'mup1
+                price = Val(partrec0.cost0)
+                markup = (price * (Val(Mid(rubtext2, 23, 8)) / 100))
                 If Val(partrec0.TaxBeforMarkup0) <> 0 Then
-                    idiot1 = idiot * (Val(partrec0.tax0) / 100)
-                    idiot = idiot + idiot2 + idiot1
+                    tax = price * (Val(partrec0.tax0) / 100)
+                    price = price + markup + tax
                 Else
-                    idiot = idiot + idiot2 ' markap was not taxed
-                    idiot1 = idiot * Val(partrec0.tax0) / 100
-                    idiot = idiot + idiot1
+                    price = price + markup ' markap was not taxed
+                    tax = price * Val(partrec0.tax0) / 100
+                    price = price + tax
                 End If
                 ' Bulk and Trade both come from the second markup, so the old file's three markups
                 ' fill four new price levels.
-                partrec0.Bulk0 = Format(idiot, "0.00") & " "  'mup2
-                partrec0.Trade0 = Format(idiot, "0.00") & " "  'mup3
-                idiot = Val(partrec0.cost0)
-                idiot2 = (idiot * (Val(Mid(rubtext2, 31, 8)) / 100))
+                partrec0.Bulk0 = Format(price, "0.00") & " "  'mup2
+                partrec0.Trade0 = Format(price, "0.00") & " "  'mup3
+                price = Val(partrec0.cost0)
+                markup = (price * (Val(Mid(rubtext2, 31, 8)) / 100))
                 If Val(partrec0.TaxBeforMarkup0) <> 0 Then
-                    idiot1 = idiot * (Val(partrec0.tax0) / 100)
-                    idiot = idiot + idiot2 + idiot1
+                    tax = price * (Val(partrec0.tax0) / 100)
+                    price = price + markup + tax
                 Else
-                    idiot = idiot + idiot2 ' markap was not taxed
-                    idiot1 = idiot * Val(partrec0.tax0) / 100
-                    idiot = idiot + idiot1
+                    price = price + markup ' markap was not taxed
+                    tax = price * Val(partrec0.tax0) / 100
+                    price = price + tax
                 End If
-                partrec0.Retail0 = Format(idiot, "0.00") & " "     '  mup4
+                partrec0.Retail0 = Format(price, "0.00") & " "     '  mup4
                 ' The rollback prices start equal to the current ones.
                 partrec0.buy20 = partrec0.buy0
                 partrec0.cost20 = partrec0.cost0
