@@ -59,7 +59,7 @@ LoadErr:
 
             ' LastIndexOf gives a 0-based index, and the +2 turns it into the 1-based start after
             ' the host's path separator. "C:\Data\A.DAT" gives 9, and Mid returns "A.DAT".
-            pos = foundFile.ToString.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2
+            pos = foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2
             ' Names match the pattern case-blind, and "*.*" matches every name, as on Windows.
             If LCase(Mid(foundFile, pos)) Like LCase(Replace(patern, "*.*", "*")) Then listtofill.Items.Add(Mid(foundFile, pos))
         Next foundFile
@@ -301,7 +301,7 @@ LoadErr:
         Dim file1 As New System.IO.FileStream(NetPath & openname, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.ReadWrite, System.IO.FileShare.None, oldln)
         Dim file2 As New System.IO.FileStream(NetPath & opennewfile, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.ReadWrite, System.IO.FileShare.None, newln)
 
-        endi = (Val(file1.Length) / oldln)
+        endi = file1.Length / oldln
         If endi < 1 Then
             file1.Close()
             file2.Close()
@@ -1246,7 +1246,7 @@ LoadErr:
 
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
 
-        importForm.counterlabel.Text = CStr(0) & " " & fTname
+        importForm.counterlabel.Text = "0 " & fTname
         importForm.FileListBox.Refresh()
         ' There are twenty bottom lines per invoice page. The whole array is written as one
         ' 2560-byte record below.
@@ -1443,7 +1443,7 @@ LoadErr:
 
         importForm.FileListBox.Refresh()
         ReDim IvBot20.linePg20(59)
-        importForm.counterlabel.Text = CStr(0) & " " & fromname
+        importForm.counterlabel.Text = "0 " & fromname
         Dim Y As Integer
         Dim price, markup, tax As Decimal
         jj = 1
@@ -1548,7 +1548,7 @@ LoadErr:
 
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
 
-        importForm.counterlabel.Text = CStr(0) & " " & fTname
+        importForm.counterlabel.Text = "0 " & fTname
         importForm.FileListBox.Refresh()
         ReDim IvBot10.linePg10(19)
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
@@ -1722,7 +1722,7 @@ LoadErr:
         importForm.FileListBox.Refresh()
         ReDim IvBot20.linePg20(59)
 
-        importForm.counterlabel.Text = CStr(0) & " " & fromname
+        importForm.counterlabel.Text = "0 " & fromname
         Dim Y As Integer
         jj = 1
 
@@ -1812,7 +1812,7 @@ LoadErr:
         Dim checkornot As String
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
         importForm.FileListBox.Refresh()
-        importForm.counterlabel.Text = CStr(0) & " " & fTname
+        importForm.counterlabel.Text = "0 " & fTname
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
         Dim price, markup, tax As Decimal
         Dim H As Integer
@@ -2010,7 +2010,7 @@ LoadErr:
     Public Sub salesLOAD(ByVal fromname As String, ByVal ToName As String, ByVal endi As Integer, ByVal fln As Integer, ByVal Tln As Integer)
         Dim jj As Integer
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
-        importForm.counterlabel.Text = CStr(0) & " " & fromname
+        importForm.counterlabel.Text = "0 " & fromname
         importForm.FileListBox.Refresh()
         ReDim salefileRec0.salesmonth0(12)
         endi = 1
@@ -2131,7 +2131,7 @@ LoadErr:
         endi = 1
 
         Dim file1 As New System.IO.FileStream(frompath & openname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite, ln)
-        endi = Val(file1.Length) / ln
+        endi = file1.Length / ln
         Dim rub1 As New System.IO.StreamReader(file1)
         Dim chars(ln) As Char
         araycnt = 0
@@ -2199,7 +2199,7 @@ loadErr:
         endi = 1
 
         Dim file1 As New System.IO.FileStream(frompath & openname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite, ln)
-        endi = Val(file1.Length) / ln
+        endi = file1.Length / ln
         Dim rub1 As New System.IO.StreamReader(file1)
         Dim chars(ln) As Char
         araycnt = 0
@@ -2291,7 +2291,7 @@ loadErr:
         Dim file1 As New System.IO.FileStream(NetPath & openname1, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite, ln1)
         ' The count is the file length over ln1 with no rounding by Format here, so a trailing
         ' part record may still be counted.
-        endi = Val(file1.Length) / ln1
+        endi = file1.Length / ln1
         Dim rub1 As New System.IO.StreamReader(file1)
         Dim chars(ln1) As Char
         recno = 0
@@ -2351,7 +2351,7 @@ loadErr:
         endi = 1
 
         Dim file1 As New System.IO.FileStream(frompath & openname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite, ln)
-        endi = Val(file1.Length) / ln
+        endi = file1.Length / ln
         Dim rub1 As New System.IO.StreamReader(file1)
         Dim chars(ln) As Char
         '
@@ -2421,7 +2421,7 @@ LoadErr:
         endi = 1
 
         Dim file1 As New System.IO.FileStream(NetPath & openname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite, ln)
-        endi = Val(file1.Length) / ln
+        endi = file1.Length / ln
         Dim rub1 As New System.IO.StreamReader(file1)
         Dim chars(ln) As Char
         ReDim contactaray0.cLine0(4)
