@@ -1252,7 +1252,7 @@ LoadErr:
         ' 2560-byte record below.
         ReDim IvBot10.linePg10(19)
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
-        FileOpen(1, NetPath & Trim(pre) & "invbot.iv4", OpenMode.Random, , OpenShare.LockReadWrite, 2560)
+        FileOpen(1, NetPath & Trim(pre) & "invbot.iv4", OpenMode.Random, , OpenShare.LockReadWrite, IvbotLn)
         Dim file1 As New System.IO.FileStream(fTname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         Dim file2 As New System.IO.FileStream(fBName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         Dim rub3 As New System.IO.StreamReader(file1)
@@ -1553,7 +1553,7 @@ LoadErr:
         ReDim IvBot10.linePg10(19)
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
 
-        FileOpen(1, NetPath & Trim(pre) & "ordbot.iv4", OpenMode.Random, , OpenShare.LockReadWrite, 2560)
+        FileOpen(1, NetPath & Trim(pre) & "ordbot.iv4", OpenMode.Random, , OpenShare.LockReadWrite, IvbotLn)
         Dim file1 As New System.IO.FileStream(fTname, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         Dim file2 As New System.IO.FileStream(fBName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 1)
         Dim rub3 As New System.IO.StreamReader(file1)

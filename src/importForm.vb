@@ -543,7 +543,7 @@ askVersion:
             ' Here the dot is not kept, so the extensions are added back. For example, "Shop.pb9"
             ' is read together with "Shop.2pb" and written as "Shop.Pbf".
             Rub = Trim(FileListBox.Text.Substring(0, FileListBox.Text.LastIndexOf(".")))
-            RWmod.partsLOAD(frompath & Trim(Rub) & ".pb9", frompath & Trim(Rub) & ".2pb", NetPath & Trim(Rub) & ".Pbf", 0, 128, 227, 416)
+            RWmod.partsLOAD(frompath & Trim(Rub) & ".pb9", frompath & Trim(Rub) & ".2pb", NetPath & Trim(Rub) & ".Pbf", 0, 128, 227, partln)
 
 
             Application.DoEvents()
@@ -607,7 +607,7 @@ askVersion:
             ' Replaces the last character of the name, so "Shop.pbf" becomes "Shop.pbr". upRec
             ' type 1 receives 416 and 448 as record lengths.
             Rub = Mid(Trim(FileListBox.Text), 1, Len(Trim(FileListBox.Text)) - 1) & "r"
-            RWmod.upRec(Trim(FileListBox.Text), Rub, 1, CNT, 416, 448)
+            RWmod.upRec(Trim(FileListBox.Text), Rub, 1, CNT, partln, 448)
             ' Progress is 50 + 20 * (ctr + 1) / count. For example, 4 files at ctr 1 gives 50 + 20
             ' / 2 = 60, and the last file reaches 70. An empty list never enters the loop, so
             ' there is no division by zero.
@@ -937,7 +937,7 @@ askVersion:
                 FileListBox.SetSelected(ctr, True)
                 typ = 0
                 part = 1
-                RWmod.loadone(Trim(FileListBox.Text), typ, part, 17, 2048)
+                RWmod.loadone(Trim(FileListBox.Text), typ, part, 17, posCompSetupln)
             Next
 
             fileN = "??-??-bot*.arc"
@@ -996,7 +996,7 @@ askVersion:
             For ctr = 0 To FileListBox.Items.Count - 1
                 FileListBox.SetSelected(ctr, True)
                 Rub = Mid(Trim(FileListBox.Text), 1, Len(Trim(FileListBox.Text)) - 1) & "r"
-                RWmod.upRec(Trim(FileListBox.Text), Rub, 1, CNT, 416, 448)
+                RWmod.upRec(Trim(FileListBox.Text), Rub, 1, CNT, partln, 448)
                 ProgressBar1.Value = 50 + (20 / (FileListBox.Items.Count / (ctr + 1)))
                 ProgressBar1.Refresh()
                 Application.DoEvents()

@@ -631,7 +631,6 @@ Module importMod
     ''' spare.
     ''' </summary>
     Public Const partln As Integer = 416
-    Public Const partln1 As Integer = 416
     Public savestruct0 As SAVESTRUCT
     Public partrec0 As Partrec
     Structure Partrec
