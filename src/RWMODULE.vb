@@ -251,8 +251,6 @@ LoadErr1:
                     ledrec0.araynum0 = Format(0, "00000")
                     ledrec0.reconDate0 = Space(10)
                     ledrec0.AcctSuppNum0 = "00000"
-                    ledrec0.reconDate0 = "          "
-                    ledrec0.AcctSuppNum0 = "00000"
 
                     ledrec0.spare0 = " "
                     FilePut(1, ledrec0, reccnt)
@@ -429,12 +427,10 @@ loadErr:
         filtertext = rubfield
     End Function
     Public Sub LOADcats(ByVal fgname As String, ByVal fcatName As String, ByVal ToName As String, ByVal araycnt As Integer, ByVal fcln As Integer, ByVal fgln As Integer, ByVal Tln As Integer)
-        Dim jj As Integer
         Dim J1 As Integer
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
 
         importForm.FileListBox.Refresh()
-        jj = 1
         FileOpen(1, fcatName, OpenMode.Random, , OpenShare.LockReadWrite, fcln)
         FileOpen(3, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
         ' All 150 category slots are filled with "XXX" placeholders first, so category numbers
@@ -537,17 +533,14 @@ LoadErr:
         If file3 IsNot Nothing Then file3.Close()
         FileClose(3)
         MsgBox(ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
-        jj = 0
 
     End Sub
     Public Sub LOADbanks(ByVal fname As String, ByVal ToName As String, ByVal araycnt As Integer, ByVal fln As Integer, ByVal Tln As Integer)
-        Dim jj As Integer
         Dim J1 As Integer
 
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
 
         importForm.FileListBox.Refresh()
-        jj = 1
         FileOpen(2, ToName, OpenMode.Random, , OpenShare.LockReadWrite, Tln)
         ' All 40 bank records get defaults first, so banks past the nine in the old file still
         ' read as valid empty entries.
@@ -611,7 +604,6 @@ LoadErr:
         If file3 IsNot Nothing Then file3.Close()
         FileClose(2)
         MsgBox(ToName & "  " & Str(J1) & " Record could not be loaded " & Err.Description)
-        jj = 0
     End Sub
     Public Sub loadstocktots(ByVal fname As String, ByVal openname As String, ByVal rcnum As Integer, ByVal fln As Integer, ByVal tln As Integer)
         importForm.FileListBox.Refresh()
@@ -1259,15 +1251,12 @@ LoadErr:
         Dim rub4 As New System.IO.StreamReader(file2)
         Dim chars1(0) As Char
         Dim chars2(0) As Char
-        Dim j, jj1, jj2 As Long
+        Dim j As Long
         Dim endi As Integer
         Dim rubtext1, rubtext2 As String
         Dim H As Integer
         Dim Y As Integer
         Dim price, markup, tax As Decimal
-
-        jj1 = file1.Length
-        jj2 = file2.Length
 
         ' The record count is rounded, so a trailing partial record counts only when it is over
         ' half a record.
@@ -1455,10 +1444,8 @@ LoadErr:
         Dim rub1 As New System.IO.StreamReader(file2)
         Dim chars(0) As Char
         Dim datumname As String
-        Dim J As Integer
         Dim H As Integer
         Dim j1 As Long
-        J = 0
         H = -1
         CNT = 0
         datumname = ""
@@ -1560,14 +1547,11 @@ LoadErr:
         Dim rub4 As New System.IO.StreamReader(file2)
         Dim chars1(0) As Char
         Dim chars2(0) As Char
-        Dim j, jj1, jj2 As Long
+        Dim j As Long
         Dim endi As Integer
         Dim rubtext1, rubtext2 As String
         Dim H As Integer
         Dim Y As Integer
-
-        jj1 = file1.Length
-        jj2 = file2.Length
 
         endi = Format(file1.Length / fTln, "0")
         H = -1
@@ -1734,10 +1718,8 @@ LoadErr:
         Dim rub1 As New System.IO.StreamReader(file2)
         Dim chars(0) As Char
         Dim datumname As String
-        Dim J As Integer
         Dim H As Integer
         Dim j1 As Long
-        J = 0
         H = -1
         CNT = 0
         datumname = ""
@@ -1822,11 +1804,9 @@ LoadErr:
         Dim rub4 As New System.IO.StreamReader(file2)
         Dim chars1(0) As Char
         Dim chars2(0) As Char
-        Dim j, jj1, jj2 As Long
+        Dim j As Long
         Dim rubtext1, rubtext2 As String
 
-        jj1 = file1.Length
-        jj2 = file2.Length
         '
         endi = Format(file1.Length / fTln, "0")
         H = -1
@@ -1951,7 +1931,6 @@ LoadErr:
                 partrec0.minstk0 = "0"
                 partrec0.Build0 = "0"
                 partrec0.NoPrint0 = Trim(Mid(rubtext1, 111, 1)) & " "
-                partrec0.Hire0 = "0"
                 partrec0.Hire0 = "0"
                 partrec0.TempTag0 = Trim(Mid(rubtext1, 110, 1)) & " "
                 partrec0.SuppAct0 = Trim(Mid(rubtext1, 106, 4)) & " "
