@@ -1007,7 +1007,7 @@ LoadErr:
         MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         jj1 = 0
     End Sub
-    Public Sub SuppCustOtherFiles(ByVal fromname As String, ByVal ToName As String, ByVal araycnt As Integer, ByVal fln As Integer, ByVal Tln As Integer)
+    Public Sub SuppCustOtherFiles(ByVal fromname As String, ByVal ToName As String, ByVal typ As Integer, ByVal fln As Integer, ByVal Tln As Integer)
 
         On Error GoTo LoadErr ' on error find out what is wrong and fix it
         Dim jj1, j1 As Long
@@ -1047,25 +1047,25 @@ LoadErr:
 
 
                 If H1 > 1 Then
-                    ' araycnt selects the layout. 0 and 2 are 200-character memos, 1 and 3 are
+                    ' typ selects the layout. 0 and 2 are 200-character memos, 1 and 3 are
                     ' 2000-character notes, 4 is bank details and 5 is document links.
-                    If araycnt = 0 Then
+                    If typ = 0 Then
                         memo0.TextMemo0 = Mid(datumname, 1, 200)
                         FilePut(1, memo0, H1 - 1)
                     End If
-                    If araycnt = 1 Then
+                    If typ = 1 Then
                         note0.TextNotes0 = Mid(datumname, 1, 2000)
                         FilePut(1, note0, H1 - 1)
                     End If
-                    If araycnt = 2 Then
+                    If typ = 2 Then
                         memo0.TextMemo0 = Mid(datumname, 1, 200)
                         FilePut(1, memo0, H1 - 1)
                     End If
-                    If araycnt = 3 Then
+                    If typ = 3 Then
                         note0.TextNotes0 = Mid(datumname, 1, 2000)
                         FilePut(1, note0, H1 - 1)
                     End If
-                    If araycnt = 4 Then
+                    If typ = 4 Then
                         CustActbank0.CustBankName0 = BCaseF(Mid(datumname, 1, 25), 1)
                         CustActbank0.CustBankBranch0 = BCaseF(Trim(Mid(datumname, 26, 30)), 1) & " "
                         CustActbank0.CustBankActName0 = BCaseF(Trim(Mid(datumname, 56, 30)), 1) & " "
@@ -1076,7 +1076,7 @@ LoadErr:
                     End If
 
 
-                    If araycnt = 5 Then
+                    If typ = 5 Then
                         Docrec0.recnum0 = Mid(datumname, 1, 10)
                         Docrec0.index0 = Trim(Mid(datumname, 11, 15)) & " "
                         ' Document names are rebuilt under NetPath's docman folder, keeping only
@@ -1109,7 +1109,7 @@ LoadErr:
         End If
 
         Reset()
-        MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
+        MsgBox(fromname & " to " & ToName & "  " & Str(typ) & " Record could not be loaded " & Err.Description)
         On Error Resume Next
 
         rub1 = Nothing
