@@ -44,7 +44,7 @@ LoadErr:
         ERrs = openname & " Record could not be loaded " & Str(Err.Number) & " - " & Err.Description
         MsgBox(ERrs)
     End Sub
-    Public Sub FileFillList(listtofill As ListBox, frompath1 As String, patern As String, Optional dontclearlist As Integer = 0)
+    Public Sub FileFillList(listtofill As ListBox, frompath1 As String, pattern As String, Optional dontclearlist As Integer = 0)
         Dim name As String
         Dim pos As Integer
         On Error GoTo ErrorDir  ' on error find out what is wrong and continue
@@ -61,7 +61,7 @@ LoadErr:
             ' the host's path separator. "C:\Data\A.DAT" gives 9, and Mid returns "A.DAT".
             pos = foundFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2
             ' Names match the pattern case-blind, and "*.*" matches every name, as on Windows.
-            If LCase(Mid(foundFile, pos)) Like LCase(Replace(patern, "*.*", "*")) Then listtofill.Items.Add(Mid(foundFile, pos))
+            If LCase(Mid(foundFile, pos)) Like LCase(Replace(pattern, "*.*", "*")) Then listtofill.Items.Add(Mid(foundFile, pos))
         Next foundFile
         listtofill.Refresh()
         Application.DoEvents()
